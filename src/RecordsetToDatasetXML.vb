@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 Imports System.Data
 Imports System.Windows.Forms
 
-<ComClass("0038b6bc-f954-48d6-b883-25f26c17bb37", "a55b616d-a28d-4301-82e3-dd30bcaec2ff", "aa274cb0-b465-46d7-bb10-da31a3a5b943")> _
+<ComClass(RecordsetToDatasetXML.ClassId, RecordsetToDatasetXML.InterfaceId, RecordsetToDatasetXML.EventsId)> _
 Public Class RecordsetToDatasetXML
 
     ' ------------------------------------------------------------------------------
@@ -17,7 +17,7 @@ Public Class RecordsetToDatasetXML
 #End Region
 
     ''' <summary>
-    ''' These must match the GUIDs in the ComClass attribute; changing either set breaks COM clients
+    ''' The GUIDs of the ComClass attribute; changing them breaks COM clients
     ''' that are already registered.
     ''' </summary>
     Public Const ClassId As String = "0038b6bc-f954-48d6-b883-25f26c17bb37"
